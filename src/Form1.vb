@@ -133,12 +133,12 @@ Public Class Form1
 
     ''' <summary>
     ''' Column 1 takes the remaining width: with the designer sizes, 168 - 95 - 12 = 61. Label1 is
-    ''' kept 2 pixels above the bottom of the form.
+    ''' kept 2 pixels above the bottom of the form's client area, below its menu and title.
     ''' </summary>
-    Sub display()
+    Sub display() Handles MyBase.Resize
         ListView1.Columns(1).Width = ListView1.Width - ListView1.Columns(0).Width - 12
-        Label1.Width = Me.Width - 8
-        Label1.Top = Me.Height - Label1.Height - 2
+        Label1.Width = Me.ClientSize.Width - 8
+        Label1.Top = Me.ClientSize.Height - Label1.Height - 2
 
     End Sub
 
@@ -433,6 +433,7 @@ Public Class Form1
         Dim oFolder As SmsMessageFolder
         Dim objName
         i = 0
+        ReDim subfolder(0)
 
         ' Posteingang Array auslesen------------------
         objFolders = oOutlook.SmsAccount.Folders
@@ -716,6 +717,7 @@ Public Class Form1
         ' CInt(50 + i2 * 50 / 3): 67, 83, 100.
         For i2 = 1 To 3
             ' Posteingang Array auslesen------------------
+            iAnzahl1 = 0
             objFolders = oOutlook.SmsAccount.Inbox.Folders
             For Each oFolder In objFolders
 
@@ -775,8 +777,8 @@ Public Class Form1
         iSave = iAnzahl1
         ' A second round over DeletedItems repeats the removal iSave times, iSave being the count
         ' reached in the first round.
-        iAnzahl1 = 0
         For i4 = 1 To iSave
+            iAnzahl1 = 0
             For Each oFolder In objFolders
                 objName = oFolder.Name
                 oOutlook.SmsAccount.DeletedItems.Folders.RemoveAt(iAnzahl1) 'Outlook Bug
@@ -885,7 +887,7 @@ Public Class Form1
             Exit Sub
         End If
 
-        Dim s As String, vi, src, ton As Sound
+        Dim s As String, vi As Object, src As String, ton As Sound
         Dim mod2 As Object
 
         'Sicherheitsabfrage
@@ -1184,12 +1186,14 @@ Public Class Form1
             hauptordner = Mid(strordner, 1, sp1 - 1)
             untterordner = Mid(strordner, sp1 + 1, 12)
 
-            If hauptordner = "Inbox" Or hauptordner = "Posteingang" Then smstxt = oOutlook.SmsAccount.Inbox.Folders(untterordner)
-            If hauptordner = "Outbox" Or hauptordner = "Postausgang" Then smstxt = oOutlook.SmsAccount.Outbox.Folders(untterordner)
-            If hauptordner = "Drafts" Or hauptordner = "Entwürfe" Then smstxt = oOutlook.SmsAccount.Drafts.Folders(untterordner)
-            If hauptordner = "DeletedItems" Or hauptordner = "Gelöschte Objekte" Then smstxt = oOutlook.SmsAccount.DeletedItems.Folders(untterordner)
-            If hauptordner = "SentItems" Or hauptordner = "Gesendete Objekte" Then smstxt = oOutlook.SmsAccount.SentItems.Folders(untterordner)
-            oOutlook.SmsAccount.Inbox.Folders.Remove(smstxt)
+            Dim eltern As Object
+            If hauptordner = "Inbox" Or hauptordner = "Posteingang" Then eltern = oOutlook.SmsAccount.Inbox.Folders
+            If hauptordner = "Outbox" Or hauptordner = "Postausgang" Then eltern = oOutlook.SmsAccount.Outbox.Folders
+            If hauptordner = "Drafts" Or hauptordner = "Entwürfe" Then eltern = oOutlook.SmsAccount.Drafts.Folders
+            If hauptordner = "DeletedItems" Or hauptordner = "Gelöschte Objekte" Then eltern = oOutlook.SmsAccount.DeletedItems.Folders
+            If hauptordner = "SentItems" Or hauptordner = "Gesendete Objekte" Then eltern = oOutlook.SmsAccount.SentItems.Folders
+            smstxt = eltern(untterordner)
+            eltern.Remove(smstxt)
 
         Else
             'Einzelordner löschen
@@ -1230,10 +1234,10 @@ Public Class Form1
         If Sprache = 0 Then
             titel = "Hilfe..."
             s = "Sicherung:" & n
-            s = s & "Das Programm sichert alle SMS in allen Ordnern und Unterordnern in das Verzeichnis '" & Pfad & " Backup\' "
+            s = s & "Das Programm sichert alle SMS in allen Ordnern und Unterordnern in das Verzeichnis '" & Pfad & "Backup\' "
             s = s & "Sie können angeben, ob die vorhanden Sicherungen überschrieben oder angehängt werden sollen. " & n & n
             s = s & "Wiederherstellen: " & n
-            s = s & "Hierbei werden aus den vorhanden Sicherungen aus dem Verzeichnis '" & Pfad & " Backup\'  alle SMS und Unterordner wiederhergestellt. "
+            s = s & "Hierbei werden aus den vorhanden Sicherungen aus dem Verzeichnis '" & Pfad & "Backup\'  alle SMS und Unterordner wiederhergestellt. "
             s = s & "Das können Sie auch auf einem 2. Gerät machen, indem Sie das Programm auf dem 2. Gerät installieren und das Verzeichnis 'Backup' mit allen Dateien "
             s = s & "auf das Zielgerät in den '<Installationsordner>\Backup' kopieren. " & n & n
             s = s & "Löschen: " & n
@@ -1242,10 +1246,10 @@ Public Class Form1
             s = s & "missbräuchliche Benutzung des Programms. "
         Else
             s = "Backup:" & n
-            s = s & "The program saves all SMS in all folders and subdirectories into the folder ' " & Pfad & " Backup\' "
+            s = s & "The program saves all SMS in all folders and subdirectories into the folder '" & Pfad & "Backup\' "
             s = s & "You can specify, wether the existing Backups shall be overwritten or attched. " & n & n
             s = s & "Restore: " & n
-            s = s & "At this all existing Backups from the folder '" & Pfad & " Backup\' and all SMS and sub folders will be restored. "
+            s = s & "At this all existing Backups from the folder '" & Pfad & "Backup\' and all SMS and sub folders will be restored. "
             s = s & "This you can do also on a second device, while you install the program on the second device and copy the folder 'Backup' with all files "
             s = s & " to the target device into the '<Installation folder>\Backup'. " & n & n
             s = s & "Deleting: " & n
