@@ -2,6 +2,9 @@ Imports InTheHand.WindowsMobile.PocketOutlook
 
 Public Class Form1
 
+    ' Set by smsx and backup when a read or write fails, so the backup does not report success.
+    Private fehler As Boolean
+
 	Public Sub New()
 		MyBase.New()
 
@@ -254,6 +257,8 @@ Public Class Form1
         If ordner = "Entwürfe" Then objFolder = oOutlook.SmsAccount.Drafts
 
         'Pfad
+        ' A top-level folder other than the five standard ones is listed in the combo without a prefix.
+        If objFolder Is Nothing And box = -1 Then objFolder = oOutlook.SmsAccount.Folders(ordner)
         If box = 0 Then objFolder = oOutlook.SmsAccount.Folders(ordner)
         If box = 1 Then objFolder = oOutlook.SmsAccount.Inbox.Folders(ordner)
         If box = 2 Then objFolder = oOutlook.SmsAccount.Outbox.Folders(ordner)
@@ -356,6 +361,7 @@ Public Class Form1
         Next
         ' With del True nothing was listed, so the counter text is cleared.
         If del = True Then Label1.Text = ""
+        If Err.Number <> 0 Then fehler = True
 
         'Variable freigeben
         objFolder = Nothing
@@ -398,6 +404,7 @@ Public Class Form1
         If var = 6 Then anh = True
         'überschreiben
         If var = 7 Then anh = False
+        fehler = False
 
 
         'Sichern von anderen Orndnern
@@ -516,6 +523,7 @@ Public Class Form1
 
             Next
         End If
+        oOutlook.Dispose()
 
         'Unterordner sichern Liste Sichern Subfolder
         If anh = False Or subfolder.Length > 0 Then
@@ -532,10 +540,18 @@ Public Class Form1
             oWriteFile.Flush()
             oWriteFile.Close()
         End If
+        If Err.Number <> 0 Then fehler = True
 
 
         smsx("Inbox")
         backup("Inbox") 'Alle SMS hinten als letztes, damit nach dem lesen die Inbox temp geleert wird
+
+        ' A failed read or write ends with this message, without the success message and sound.
+        If fehler Then
+            If Sprache = 0 Then MsgBox("Die Sicherung ist fehlgeschlagen: nicht alle SMS wurden im Verzeichnis '" & Pfad & "Backup\' gespeichert.", MsgBoxStyle.Critical, "Sichern...")
+            If Sprache = 1 Then MsgBox("The backup failed: not all SMS were saved in the directory '" & Pfad & "Backup\'.", MsgBoxStyle.Critical, "Backup...")
+            Exit Sub
+        End If
 
         If Sprache = 0 Then
             u = "Sie finden die Backupdaten aller Ordner im Verzeichnis '" & Pfad & "Backup\', z.B. 'SMS-Inbox.txt'. Kopieren Sie die Dateien auf Ihren Desktop PC "
@@ -609,6 +625,7 @@ Public Class Form1
         Next
         oWriteFile.Flush()
         oWriteFile.Close()
+        If Err.Number <> 0 Then fehler = True
 
         'Maus ändern
         Power = True
@@ -1291,6 +1308,7 @@ Public Class Form1
         Dim strTXT1 As String = "Gesendete Ob"
         Dim item As SmsMessageFolder = oOutlook.SmsAccount.DeletedItems.Folders(strTXT1)
         oOutlook.SmsAccount.DeletedItems.Folders.Remove(item)
+        oOutlook.Dispose()
 
     End Sub
 End Class

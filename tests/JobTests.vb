@@ -39,7 +39,9 @@ Public Class JobTests
 
     <Fact>
     Sub ShowFolder_ChoosingAComboEntryListsThatFolder()
-        Dim form = Start(Beispiel)
+        Dim form = Start(Beispiel & vbLf & "Eigene|1|2026-11-30T12:00:00Z|Anna|0160||Oben")
+        form.ComboBox1.SelectedItem = "Eigene"
+        Assert.Equal("Oben", form.ListView1.Items.Cast(Of ListViewItem)().Single().SubItems(3).Text)
         form.ComboBox1.SelectedItem = "SentItems\Alt"
         Assert.Equal("Alt", form.ListView1.Items.Cast(Of ListViewItem)().Single().SubItems(3).Text)
         form.ComboBox1.SelectedItem = "Outbox"
@@ -61,6 +63,11 @@ Public Class JobTests
         Assert.Equal({"10", "Inbox-Work", "Inbox-Privat", "Inbox-Sport", "Drafts-Ideen", "Drafts-Mehr", "DeletedItems-Gesendete Ob",
                       "DeletedItems-Alt1", "DeletedItems-Alt2", "DeletedItems-Alt3", "SentItems-Alt"}, File.ReadAllLines(Backup("Subfolder.txt")))
         Assert.Contains(Backup(""), Shown.Last().Replace("\", "/"))
+
+        File.Delete(Backup("SMS-Outbox.txt")) : Directory.CreateDirectory(Backup("SMS-Outbox.txt"))
+        Answer(DialogResult.Yes, DialogResult.No, DialogResult.OK)
+        form.MenuItem3.PerformClick()
+        Assert.StartsWith("The backup failed", Shown.Last())
     End Sub
 
     <Fact>
