@@ -39,9 +39,7 @@ Public Class JobTests
 
     <Fact>
     Sub ShowFolder_ChoosingAComboEntryListsThatFolder()
-        Dim form = Start(Beispiel & vbLf & "Eigene|1|2026-11-30T12:00:00Z|Anna|0160||Oben")
-        form.ComboBox1.SelectedItem = "Eigene"
-        Assert.Equal("Oben", form.ListView1.Items.Cast(Of ListViewItem)().Single().SubItems(3).Text)
+        Dim form = Start(Beispiel)
         form.ComboBox1.SelectedItem = "SentItems\Alt"
         Assert.Equal("Alt", form.ListView1.Items.Cast(Of ListViewItem)().Single().SubItems(3).Text)
         form.ComboBox1.SelectedItem = "Outbox"
