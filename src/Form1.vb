@@ -2,7 +2,7 @@ Imports InTheHand.WindowsMobile.PocketOutlook
 
 Public Class Form1
 
-    ' Set by smsx and backup when a read or write fails, so the backup does not report success.
+    ' Set when smsx, backup or the Subfolder.txt write fails, so the backup does not report success.
     Private fehler As Boolean
 
 	Public Sub New()
