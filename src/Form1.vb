@@ -393,17 +393,16 @@ Public Class Form1
         Dim u
         If Sprache = 0 Then var = MsgBox("Wollen Sie alle SMS in allen Ordnern und Unterordnern jetzt sichern?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Sichern...")
         If Sprache = 1 Then var = MsgBox("Would you like to save all SMS in all folders and subfolders now?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Backup...")
-        ' MsgBox returns 6 for Yes, 7 for No and 2 for Cancel.
-        If var = 7 Then Exit Sub
+        If var = MsgBoxResult.No Then Exit Sub
 
         If Sprache = 0 Then var = MsgBox("Wollen Sie die Daten an die vorhandene Sicherung anhängen? (ja=anhängen  nein=überschreiben)", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Anhängen...")
         If Sprache = 1 Then var = MsgBox("Would you like to attach the data on an exist backup? (yes=attach    no=overwrite)", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Attach...")
-        If var = 2 Then Exit Sub
+        If var = MsgBoxResult.Cancel Then Exit Sub
 
         'anhängen
-        If var = 6 Then anh = True
+        If var = MsgBoxResult.Yes Then anh = True
         'überschreiben
-        If var = 7 Then anh = False
+        If var = MsgBoxResult.No Then anh = False
         fehler = False
 
 
@@ -642,7 +641,7 @@ Public Class Form1
         If Sprache = 0 Then var = MsgBox("Wollen Sie den gesamten SMS Posteingang löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...")
         If Sprache = 1 Then var = MsgBox("Would you like to delete the SMS in folder 'Inbox'?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Delete...")
         'Keine
-        If var = 7 Then Exit Sub
+        If var = MsgBoxResult.No Then Exit Sub
 
         'löschen
         Me.Refresh()
@@ -1083,7 +1082,7 @@ Public Class Form1
                     Dim newSms As New SmsMessage()
 
                     newSms.To.Add(New Recipient(txt4))
-                    newSms.Properties(CType(&HE060040, MessageProperty)) = datum
+                    newSms.Properties(MessageProperty.DeliveryTime) = datum
                     newSms.Body = strtext4
                     newSms.From = New Recipient(strname, strnummer)
                     newSms.Update()
@@ -1246,7 +1245,7 @@ Public Class Form1
         'Help-program
 
         Dim s, titel, n As Object
-        n = Chr(13) & Chr(10)
+        n = vbCrLf
 
         If Sprache = 0 Then
             titel = "Hilfe..."
@@ -1277,7 +1276,7 @@ Public Class Form1
         End If
 
         If ppc = True Then
-            MsgBoxB(s, 32, titel)
+            MsgBoxB(s, MsgBoxStyle.Question, titel)
         Else
             MsgBox(s, MsgBoxStyle.Question, titel)
         End If
