@@ -99,11 +99,7 @@ Public Class Form1
         'Bildschirmausflösung einstellen
         If vga = True Then
             ' With vga the list icons are 32x32 pixels.
-            Dim imageResolution As Size
-            imageResolution = New Size(0, 0)
-            imageResolution.Height = 32
-            imageResolution.Width = 32
-            ImageList1.ImageSize = imageResolution
+            ImageList1.ImageSize = New Size(32, 32)
         End If
 
         'Varianten Initialisierung
@@ -1040,11 +1036,10 @@ Public Class Form1
 
                 If strtext <> "" Then
                     'Splitten der Daten
-                    Dim mySplit As String = strtext
                     ' Fields are id;name;number;date;body;to, in the order backup writes them.
                     ' Backup turned semicolons in name, number, date and body into commas, so
                     ' restored text shows commas where semicolons were.
-                    Dim Posten As String() = mySplit.Split(";")
+                    Dim Posten As String() = strtext.Split(";")
 
                     'Daten lesen
                     strID = Posten(0)
@@ -1053,7 +1048,7 @@ Public Class Form1
                     ' The date column was written by ToString in smsx with the current culture and
                     ' is parsed here by CDate with the current culture. A backup therefore reads
                     ' back only under the same date format settings.
-                    dat = CDate(FormatDateTime(CDate(Posten(3)), DateFormat.GeneralDate))
+                    dat = CDate(Posten(3))
                     strtext4 = Posten(4)
                     txt4 = Posten(5)
 
@@ -1149,10 +1144,8 @@ Public Class Form1
 
         'Ordner anwählen
         If Power = False Then Exit Sub
-        Dim item
 
-        item = ComboBox1.Text
-        smsx(item, False) 'Anzeigen
+        smsx(ComboBox1.Text, False) 'Anzeigen
 
     End Sub
 
