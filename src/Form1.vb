@@ -591,27 +591,27 @@ Public Class Form1
         ' such as umlauts is altered on restore.
         Dim oWriteFile As IO.StreamWriter = New System.IO.StreamWriter(strfile, anh, System.Text.Encoding.Default)
 
-        Dim strBody As String = ""
+        Dim strZeile As String = ""
 
         Dim iCount As Object = ListView1.Items.Count
 
         'Körper
         For i = 0 To iCount - 1
-            Dim strDate As String = ListView1.Items(i).Text
-            Dim strDate2 As String = ListView1.Items(i).SubItems(1).Text
-            Dim strDate3 As String = ListView1.Items(i).SubItems(2).Text
-            Dim strDate4 As String = ListView1.Items(i).SubItems(3).Text
-            Dim strDate5 As String = ListView1.Items(i).SubItems(4).Text
+            Dim strName As String = ListView1.Items(i).Text
+            Dim strNummer As String = ListView1.Items(i).SubItems(1).Text
+            Dim strDatum As String = ListView1.Items(i).SubItems(2).Text
+            Dim strText As String = ListView1.Items(i).SubItems(3).Text
+            Dim strEmpfaenger As String = ListView1.Items(i).SubItems(4).Text
 
-            strDate4 = Replace(strDate4, vbCrLf, " ")
-            strDate = Replace(strDate, ";", ",")
-            strDate2 = Replace(strDate2, ";", ",")
-            strDate3 = Replace(strDate3, ";", ",")
-            strDate4 = Replace(strDate4, ";", ",")
+            strText = Replace(strText, vbCrLf, " ")
+            strName = Replace(strName, ";", ",")
+            strNummer = Replace(strNummer, ";", ",")
+            strDatum = Replace(strDatum, ";", ",")
+            strText = Replace(strText, ";", ",")
 
             ' The leading index starts at 0 in every call, so appended runs repeat the numbers.
-            strBody = i & ";" & strDate & ";" & strDate2 & ";" & strDate3 & ";" & strDate4 & ";" & strDate5
-            oWriteFile.WriteLine(strBody)
+            strZeile = i & ";" & strName & ";" & strNummer & ";" & strDatum & ";" & strText & ";" & strEmpfaenger
+            oWriteFile.WriteLine(strZeile)
 
             'Progress Bar
             Label1.Text = "Backup: " & (i + 1)
