@@ -228,7 +228,7 @@ Public Class Form1
 
         'Ordner einstellen
         ComboBox1.Text = ordner
-        Dim objMAPI2 As Object, smstxt As String, strstatus As String
+        Dim gelesen As Object, smstxt As String, smsdatum As String
 
         'leere Liste
         ListView1.Items.Clear()
@@ -236,7 +236,8 @@ Public Class Form1
         Dim objFolder As Object, i
         Dim oOutlook As New OutlookSession
         Dim sp1 As Object
-        Dim sp2 As String
+        Dim smsempfaenger As String
+        Dim smsname As String
         Dim smsnummer As String
 
         'SmsAccount.Folders.Item auch SmsAccount.Folders("Inbox\Eigene Ordner")
@@ -295,52 +296,52 @@ Public Class Form1
             Else
                 If unr = True Then
                     'nur ungelesen
-                    objMAPI2 = MOSmsmessage.Read
-                    If objMAPI2 = False Then
+                    gelesen = MOSmsmessage.Read
+                    If gelesen = False Then
 
                         vi = vi + 1
                         'Anzeigen
-                        sp1 = MOSmsmessage.From.Name.ToString()
+                        smsname = MOSmsmessage.From.Name.ToString()
                         smsnummer = MOSmsmessage.From.Address.ToString()
                         ' Received is rebuilt from whole seconds and rendered in the current
                         ' culture. This string is what backup stores and restore parses.
                         dat = DateSerial(MOSmsmessage.Received.Year, MOSmsmessage.Received.Month, MOSmsmessage.Received.Day) & " " & TimeSerial(MOSmsmessage.Received.Hour, MOSmsmessage.Received.Minute, MOSmsmessage.Received.Second)
-                        strstatus = Convert.ToDateTime(dat).ToString()
+                        smsdatum = Convert.ToDateTime(dat).ToString()
                         smstxt = MOSmsmessage.Body.ToString()
-                        sp2 = MOSmsmessage.To.ToString()
+                        smsempfaenger = MOSmsmessage.To.ToString()
 
                         'smstxt ersetzung
                         smstxt = Replace(smstxt, vbCrLf, " ")
 
                         item = New ListViewItem
                         ListView1.Items.Add(item)
-                        item.Text = sp1
+                        item.Text = smsname
                         item.SubItems.Add(smsnummer)
-                        item.SubItems.Add(strstatus)
+                        item.SubItems.Add(smsdatum)
                         item.SubItems.Add(smstxt)
-                        item.SubItems.Add(sp2)
+                        item.SubItems.Add(smsempfaenger)
                         item.ImageIndex = 0
                     End If
                 Else
                     vi = vi + 1
                     'alle Felder anzeigen
-                    sp1 = MOSmsmessage.From.Name.ToString()
+                    smsname = MOSmsmessage.From.Name.ToString()
                     smsnummer = MOSmsmessage.From.Address.ToString()
                     dat = DateSerial(MOSmsmessage.Received.Year, MOSmsmessage.Received.Month, MOSmsmessage.Received.Day) & " " & TimeSerial(MOSmsmessage.Received.Hour, MOSmsmessage.Received.Minute, MOSmsmessage.Received.Second)
-                    strstatus = Convert.ToDateTime(dat).ToString()
+                    smsdatum = Convert.ToDateTime(dat).ToString()
 
                     ' Line breaks in the body stay in this branch; backup replaces CrLf with a
                     ' space when it writes the file.
                     smstxt = MOSmsmessage.Body.ToString()
-                    sp2 = MOSmsmessage.To.ToString()
+                    smsempfaenger = MOSmsmessage.To.ToString()
 
                     item = New ListViewItem
                     ListView1.Items.Add(item)
-                    item.Text = sp1
+                    item.Text = smsname
                     item.SubItems.Add(smsnummer)
-                    item.SubItems.Add(strstatus)
+                    item.SubItems.Add(smsdatum)
                     item.SubItems.Add(smstxt)
-                    item.SubItems.Add(sp2)
+                    item.SubItems.Add(smsempfaenger)
                     item.ImageIndex = 0
 
                 End If
