@@ -901,7 +901,7 @@ Public Class Form1
         End If
 
         Dim s As String, vi As Object, src As String, ton As Sound
-        Dim mod2 As Object
+        Dim pos As Object
 
         'Sicherheitsabfrage
         Dim var
@@ -952,37 +952,37 @@ Public Class Form1
         'Ordnerliste lesen
         Dim oReadFile As IO.StreamReader = New System.IO.StreamReader(src, System.Text.Encoding.Default)
         Dim strtext As String
-        Dim str_new, str_name
+        Dim str_haupt, str_name
 
         'Ordner anlegen
         iSave = CInt(oReadFile.ReadLine)
 
-        ' Each entry is split at its first "-". For "Inbox-Work", mod2 is 7, str_new is "Inbox"
+        ' Each entry is split at its first "-". For "Inbox-Work", pos is 7, str_haupt is "Inbox"
         ' and str_name is "Work", with at most 12 characters. The folder is created before its
         ' messages are restored into it.
         For vi = 1 To iSave
             strtext = oReadFile.ReadLine
-            mod2 = InStr(strtext, "-") + 1
-            str_new = Mid(strtext, 1, mod2 - 2)
+            pos = InStr(strtext, "-") + 1
+            str_haupt = Mid(strtext, 1, pos - 2)
 
-            str_name = Mid(strtext, mod2, 12)
+            str_name = Mid(strtext, pos, 12)
 
-            If str_new = "" Then oOutlook.SmsAccount.Folders.AddNew(str_name)
-            If str_new = "Inbox" Then oOutlook.SmsAccount.Inbox.Folders.AddNew(str_name)
-            If str_new = "Outbox" Then oOutlook.SmsAccount.Outbox.Folders.AddNew(str_name)
-            If str_new = "DeletedItems" Then oOutlook.SmsAccount.DeletedItems.Folders.AddNew(str_name)
-            If str_new = "SentItems" Then oOutlook.SmsAccount.SentItems.Folders.AddNew(str_name)
-            If str_new = "Drafts" Then oOutlook.SmsAccount.Drafts.Folders.AddNew(str_name)
+            If str_haupt = "" Then oOutlook.SmsAccount.Folders.AddNew(str_name)
+            If str_haupt = "Inbox" Then oOutlook.SmsAccount.Inbox.Folders.AddNew(str_name)
+            If str_haupt = "Outbox" Then oOutlook.SmsAccount.Outbox.Folders.AddNew(str_name)
+            If str_haupt = "DeletedItems" Then oOutlook.SmsAccount.DeletedItems.Folders.AddNew(str_name)
+            If str_haupt = "SentItems" Then oOutlook.SmsAccount.SentItems.Folders.AddNew(str_name)
+            If str_haupt = "Drafts" Then oOutlook.SmsAccount.Drafts.Folders.AddNew(str_name)
 
             s = Pfad & "Backup\SMS-" & strtext & ".txt"
 
             'Backup-Datei auslesen
-            If str_new = "" Then restore(9, s, str_name)
-            If str_new = "Inbox" Then restore(10, s, str_name)
-            If str_new = "Outbox" Then restore(11, s, str_name)
-            If str_new = "DeletedItems" Then restore(12, s, str_name)
-            If str_new = "SentItems" Then restore(13, s, str_name)
-            If str_new = "Drafts" Then restore(14, s, str_name)
+            If str_haupt = "" Then restore(9, s, str_name)
+            If str_haupt = "Inbox" Then restore(10, s, str_name)
+            If str_haupt = "Outbox" Then restore(11, s, str_name)
+            If str_haupt = "DeletedItems" Then restore(12, s, str_name)
+            If str_haupt = "SentItems" Then restore(13, s, str_name)
+            If str_haupt = "Drafts" Then restore(14, s, str_name)
 
 
             'Progress Bar
@@ -1025,15 +1025,13 @@ Public Class Form1
         'Datei lesen--------------------------------
         If IO.File.Exists(datei) Then
             Dim oReadFile As IO.StreamReader = New System.IO.StreamReader(datei, System.Text.Encoding.Default)
-            Dim strtext As String, strname As String, strtext4 As String
+            Dim strtext As String, strname As String, strsms As String
             Dim strnummer As String
-            Dim objSms As Object = 0
-            Dim strID As String, txt4 As String
+            Dim strID As String, strempfaenger As String
             Dim dat As Date
 
             Do
                 strtext = oReadFile.ReadLine
-                objSms = objSms + 1
 
                 If strtext <> "" Then
                     'Splitten der Daten
@@ -1050,8 +1048,8 @@ Public Class Form1
                     ' is parsed here by CDate with the current culture. A backup therefore reads
                     ' back only under the same date format settings.
                     dat = CDate(Posten(3))
-                    strtext4 = Posten(4)
-                    txt4 = Posten(5)
+                    strsms = Posten(4)
+                    strempfaenger = Posten(5)
 
                     'Zeit umrechnen, die Outbox ist 2 Uhr versetzt angelegt worden
                     'Abfrage, ob die eigene Zonenzeit eine Winterzeit ist, sollte dies der Fall sein
@@ -1068,7 +1066,7 @@ Public Class Form1
                     If TimeZone.CurrentTimeZone.IsDaylightSavingTime(Now) = False Then datum = DateAdd(DateInterval.Hour, -1, datum)
 
                     'Prüfung auf leere Einträge
-                    If txt4 = "" Then txt4 = "000" '+
+                    If strempfaenger = "" Then strempfaenger = "000" '+
                     ' Empty To and number fields become "000" and an empty sender name becomes
                     ' "unknow". Every restored message therefore gets a recipient and a sender.
                     If strname = "" Then strname = "unknow" 'SMS Absender leer
@@ -1077,9 +1075,9 @@ Public Class Form1
                     ' Create a new message and set values.
                     Dim newSms As New SmsMessage()
 
-                    newSms.To.Add(New Recipient(txt4))
+                    newSms.To.Add(New Recipient(strempfaenger))
                     newSms.Properties(MessageProperty.DeliveryTime) = datum
-                    newSms.Body = strtext4
+                    newSms.Body = strsms
                     newSms.From = New Recipient(strname, strnummer)
                     newSms.Update()
                     newSms.Read = True
