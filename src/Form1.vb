@@ -266,19 +266,19 @@ Public Class Form1
         sp1 = InStr(ordner, "\")
         If sp1 > 0 Then
             'untergeordnert
-            Dim hauptordner As String, untterordner As String
+            Dim hauptordner As String, unterordner As String
             hauptordner = Mid(ordner, 1, sp1 - 1)
             ' Only the first 12 characters after the first backslash are used as the subfolder
             ' name. Example: "Inbox\Work" gives parent "Inbox" and subfolder "Work". Restore and
             ' folder deletion use the same 12-character limit.
-            untterordner = Mid(ordner, sp1 + 1, 12)
-            If hauptordner = "" Then objFolder = oOutlook.SmsAccount.Folders(untterordner)
+            unterordner = Mid(ordner, sp1 + 1, 12)
+            If hauptordner = "" Then objFolder = oOutlook.SmsAccount.Folders(unterordner)
 
-            If hauptordner = "Inbox" Or hauptordner = "Posteingang" Then objFolder = oOutlook.SmsAccount.Inbox.Folders(untterordner)
-            If hauptordner = "Outbox" Or hauptordner = "Postausgang" Then objFolder = oOutlook.SmsAccount.Outbox.Folders(untterordner)
-            If hauptordner = "Drafts" Or hauptordner = "Entwürfe" Then objFolder = oOutlook.SmsAccount.Drafts.Folders(untterordner)
-            If hauptordner = "DeletedItems" Or hauptordner = "Gelöschte Objekte" Then objFolder = oOutlook.SmsAccount.DeletedItems.Folders(untterordner)
-            If hauptordner = "SentItems" Or hauptordner = "Gesendete Objekte" Then objFolder = oOutlook.SmsAccount.SentItems.Folders(untterordner)
+            If hauptordner = "Inbox" Or hauptordner = "Posteingang" Then objFolder = oOutlook.SmsAccount.Inbox.Folders(unterordner)
+            If hauptordner = "Outbox" Or hauptordner = "Postausgang" Then objFolder = oOutlook.SmsAccount.Outbox.Folders(unterordner)
+            If hauptordner = "Drafts" Or hauptordner = "Entwürfe" Then objFolder = oOutlook.SmsAccount.Drafts.Folders(unterordner)
+            If hauptordner = "DeletedItems" Or hauptordner = "Gelöschte Objekte" Then objFolder = oOutlook.SmsAccount.DeletedItems.Folders(unterordner)
+            If hauptordner = "SentItems" Or hauptordner = "Gesendete Objekte" Then objFolder = oOutlook.SmsAccount.SentItems.Folders(unterordner)
 
         End If
 
@@ -1183,16 +1183,16 @@ Public Class Form1
 
 
         'Ordner löschen----------------------------------------------------------
-        Dim smstxt As SmsMessageFolder
+        Dim smsordner As SmsMessageFolder
         Dim oOutlook As New OutlookSession
         Dim sp1 = InStr(strordner, "\")
 
         'Info Sp HauptOrdner löschen
         If sp1 > 0 Then
             'untergeordnert löschen
-            Dim hauptordner As String, untterordner As String
+            Dim hauptordner As String, unterordner As String
             hauptordner = Mid(strordner, 1, sp1 - 1)
-            untterordner = Mid(strordner, sp1 + 1, 12)
+            unterordner = Mid(strordner, sp1 + 1, 12)
 
             Dim eltern As Object
             If hauptordner = "Inbox" Or hauptordner = "Posteingang" Then eltern = oOutlook.SmsAccount.Inbox.Folders
@@ -1200,23 +1200,23 @@ Public Class Form1
             If hauptordner = "Drafts" Or hauptordner = "Entwürfe" Then eltern = oOutlook.SmsAccount.Drafts.Folders
             If hauptordner = "DeletedItems" Or hauptordner = "Gelöschte Objekte" Then eltern = oOutlook.SmsAccount.DeletedItems.Folders
             If hauptordner = "SentItems" Or hauptordner = "Gesendete Objekte" Then eltern = oOutlook.SmsAccount.SentItems.Folders
-            smstxt = eltern(untterordner)
-            eltern.Remove(smstxt)
+            smsordner = eltern(unterordner)
+            eltern.Remove(smsordner)
 
         Else
             'Einzelordner löschen
             Select Case strordner
                 ' The case labels accept both language forms shown in the combo.
                 Case "Inbox", "Posteingang"
-                    smstxt = oOutlook.SmsAccount.Inbox
+                    smsordner = oOutlook.SmsAccount.Inbox
                 Case "Outbox", "Postausgang"
-                    smstxt = oOutlook.SmsAccount.Outbox
+                    smsordner = oOutlook.SmsAccount.Outbox
                 Case "Drafts", "Entwürfe"
-                    smstxt = oOutlook.SmsAccount.Drafts
+                    smsordner = oOutlook.SmsAccount.Drafts
                 Case "DeletedItems", "Gelöschte Objekte"
-                    smstxt = oOutlook.SmsAccount.DeletedItems
+                    smsordner = oOutlook.SmsAccount.DeletedItems
                 Case "SentItems", "Gesendete Objekte"
-                    smstxt = oOutlook.SmsAccount.SentItems
+                    smsordner = oOutlook.SmsAccount.SentItems
             End Select
 
             smsx(strordner, True)
