@@ -524,10 +524,10 @@ Public Class Form1
         'Unterordner sichern Liste Sichern Subfolder
         If anh = False Or subfolder.Length > 0 Then
             Dim iSave2
-            Dim iFolderList As String = Pfad & "Backup\Subfolder.txt"
+            Dim strFolderList As String = Pfad & "Backup\Subfolder.txt"
             ' Subfolder.txt is always overwritten, even when the message files are appended to.
             ' The first line is the count, followed by one entry per line.
-            Dim oWriteFile As IO.StreamWriter = New System.IO.StreamWriter(iFolderList, False, System.Text.Encoding.Default)
+            Dim oWriteFile As IO.StreamWriter = New System.IO.StreamWriter(strFolderList, False, System.Text.Encoding.Default)
             iSave = subfolder.Length - 1
             oWriteFile.WriteLine(iSave)
             For iSave2 = 1 To iSave
@@ -851,18 +851,18 @@ Public Class Form1
     Private Sub MenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim oOutlook As New OutlookSession
-        Dim MOSmsMessage As Object
+        Dim objFolders As Object
         Dim folder As SmsMessageFolder
-        Dim strText14
+        Dim strText
 
-        MOSmsMessage = oOutlook.SmsAccount.Inbox.Folders
+        objFolders = oOutlook.SmsAccount.Inbox.Folders
 
-        For Each folder In MOSmsMessage
+        For Each folder In objFolders
 
-            strText14 = strText14 & folder.Name
+            strText = strText & folder.Name
 
         Next
-        MsgBox(strText14)
+        MsgBox(strText)
 
     End Sub
 
